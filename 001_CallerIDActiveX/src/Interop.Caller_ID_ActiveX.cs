@@ -852,33 +852,63 @@ namespace Caller_ID_ActiveX {
     /// helper forwards to it unchanged. Changing a signature here breaks the sink helper that
     /// forwards to it.
     /// </summary>
-    [TypeLibType(((short)(16)))]
     [ComVisible(false)]
     public delegate void __cCallerID_CallerIDEventHandler([In(), MarshalAs(UnmanagedType.BStr)] string CallerName, [In(), MarshalAs(UnmanagedType.BStr)] string CallerNumber);
     
-    [TypeLibType(((short)(16)))]
     [ComVisible(false)]
     public delegate void __cCallerID_ConnectedEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void __cCallerID_DisconnectedEventHandler();
     
-    [TypeLibType(((short)(16)))]
     [ComVisible(false)]
     public delegate void __cCallerID_IdleEventHandler();
     
     [ComVisible(false)]
-    [TypeLibType(((short)(16)))]
     public delegate void __cCallerID_IncomingCallEventHandler();
     
-    [TypeLibType(((short)(16)))]
     [ComVisible(false)]
     public delegate void __cCallerID_ProcNumberEventHandler([In()] int ProcNumber, [In()] int ResultNumber);
     
-    [TypeLibType(((short)(16)))]
     [ComVisible(false)]
     public delegate void __cCallerID_RingEventHandler([In()] int RingNumber);
+    
+    /// <summary>
+    ///  Abstract:
+    ///  Subscription side of __cCallerID; the runtime routes its calls to __cCallerID_EventProvider.
+    /// </summary>
+    [ComEventInterface(typeof(__cCallerID), typeof(__cCallerID_EventProvider))]
+    [ComVisible(false)]
+    public interface __cCallerID_Event {
+        
+        void add_ProcNumber(__cCallerID_ProcNumberEventHandler value);
+        
+        void remove_ProcNumber(__cCallerID_ProcNumberEventHandler value);
+        
+        void add_IncomingCall(__cCallerID_IncomingCallEventHandler value);
+        
+        void remove_IncomingCall(__cCallerID_IncomingCallEventHandler value);
+        
+        void add_Ring(__cCallerID_RingEventHandler value);
+        
+        void remove_Ring(__cCallerID_RingEventHandler value);
+        
+        void add_Connected(__cCallerID_ConnectedEventHandler value);
+        
+        void remove_Connected(__cCallerID_ConnectedEventHandler value);
+        
+        void add_CallerID(__cCallerID_CallerIDEventHandler value);
+        
+        void remove_CallerID(__cCallerID_CallerIDEventHandler value);
+        
+        void add_Disconnected(__cCallerID_DisconnectedEventHandler value);
+        
+        void remove_Disconnected(__cCallerID_DisconnectedEventHandler value);
+        
+        void add_Idle(__cCallerID_IdleEventHandler value);
+        
+        void remove_Idle(__cCallerID_IdleEventHandler value);
+    }
     
     /// <summary>
     ///  Abstract:
@@ -895,6 +925,12 @@ namespace Caller_ID_ActiveX {
         /// wrong method.
         /// </summary>
         void _VtblGap7_482();
+        
+        /// <summary>
+        /// Selects the line that the line methods act on, as a zero-based index below NumOfLines.
+        /// </summary>
+        [DispId(1745027132)]
+        int LineIndex { get; set; }
         
         /// <summary>
         /// sKey is optional and marshaled as a BSTR.
@@ -983,5 +1019,15 @@ namespace Caller_ID_ActiveX {
         /// </summary>
         [DispId(1610809433)]
         int LineSetCallPrivilege([In()] LINECALLPRIVILEGE CallPrivilege);
+    }
+    
+    /// <summary>
+    ///  Abstract:
+    ///  The control's coclass interface: its methods and its events.
+    /// </summary>
+    [ComImport()]
+    [Guid("9416D08F-A2E7-4A24-A008-1716ECAEA222")]
+    [CoClass(typeof(cCallerIDClass))]
+    public interface cCallerID : _cCallerID, __cCallerID_Event {
     }
 }

@@ -9,6 +9,10 @@ namespace Caller_ID_ActiveX
     [global::System.Runtime.InteropServices.ComImport(), global::System.Runtime.InteropServices.Guid("105F7059-BA99-4A39-846C-381CB9CCF784"), global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FControl), global::System.Runtime.InteropServices.ClassInterface(global::System.Runtime.InteropServices.ClassInterfaceType.None), global::System.Runtime.InteropServices.ComSourceInterfaces("Caller_ID_ActiveX.__cCallerID\0\0")]
     public class cCallerIDClass : _cCallerID, cCallerID, __cCallerID_Event
     {
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void _VtblGap7_482();
+        [global::System.Runtime.InteropServices.DispId(1745027132)]
+        public virtual extern int LineIndex { [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)] get; [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)] set; }
         /// <summary>
         /// DispId values must match the type library exactly. Renumbering any method makes calls
         /// reach the wrong member or fail at run time. The optional key is marshalled as a BSTR and
@@ -77,5 +81,33 @@ namespace Caller_ID_ActiveX
         /// </summary>
         [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall), global::System.Runtime.InteropServices.DispId(1610809433)]
         public virtual extern int LineSetCallPrivilege([global::System.Runtime.InteropServices.In] LINECALLPRIVILEGE CallPrivilege);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void add_ProcNumber(__cCallerID_ProcNumberEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void remove_ProcNumber(__cCallerID_ProcNumberEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void add_IncomingCall(__cCallerID_IncomingCallEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void remove_IncomingCall(__cCallerID_IncomingCallEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void add_Ring(__cCallerID_RingEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void remove_Ring(__cCallerID_RingEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void add_Connected(__cCallerID_ConnectedEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void remove_Connected(__cCallerID_ConnectedEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void add_CallerID(__cCallerID_CallerIDEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void remove_CallerID(__cCallerID_CallerIDEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void add_Disconnected(__cCallerID_DisconnectedEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void remove_Disconnected(__cCallerID_DisconnectedEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void add_Idle(__cCallerID_IdleEventHandler value);
+        [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
+        public virtual extern void remove_Idle(__cCallerID_IdleEventHandler value);
     }
 }

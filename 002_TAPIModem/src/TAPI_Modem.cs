@@ -321,6 +321,34 @@ namespace TAPI_Modem
     public delegate void __cTapi_IdleEventHandler();
 
     /// <summary>
+    /// Subscription side of __cTapi: the runtime routes these calls to __cTapi_EventProvider.
+    /// </summary>
+    [ComEventInterface(typeof(__cTapi), typeof(__cTapi_EventProvider)), ComVisible(false)]
+    public interface __cTapi_Event
+    {
+        void add_ProcNumber(__cTapi_ProcNumberEventHandler handler);
+        void remove_ProcNumber(__cTapi_ProcNumberEventHandler handler);
+        void add_Dialing(__cTapi_DialingEventHandler handler);
+        void remove_Dialing(__cTapi_DialingEventHandler handler);
+        void add_IncomingCall(__cTapi_IncomingCallEventHandler handler);
+        void remove_IncomingCall(__cTapi_IncomingCallEventHandler handler);
+        void add_Ring(__cTapi_RingEventHandler handler);
+        void remove_Ring(__cTapi_RingEventHandler handler);
+        void add_Connected(__cTapi_ConnectedEventHandler handler);
+        void remove_Connected(__cTapi_ConnectedEventHandler handler);
+        void add_CallerID(__cTapi_CallerIDEventHandler handler);
+        void remove_CallerID(__cTapi_CallerIDEventHandler handler);
+        void add_MonitorDigit(__cTapi_MonitorDigitEventHandler handler);
+        void remove_MonitorDigit(__cTapi_MonitorDigitEventHandler handler);
+        void add_DoneGenerateDigits(__cTapi_DoneGenerateDigitsEventHandler handler);
+        void remove_DoneGenerateDigits(__cTapi_DoneGenerateDigitsEventHandler handler);
+        void add_Disconnected(__cTapi_DisconnectedEventHandler handler);
+        void remove_Disconnected(__cTapi_DisconnectedEventHandler handler);
+        void add_Idle(__cTapi_IdleEventHandler handler);
+        void remove_Idle(__cTapi_IdleEventHandler handler);
+    }
+
+    /// <summary>
     /// Connects managed handlers to the component's connection point. Each subscription gets its
     /// own sink helper and its own Advise cookie, and all add/remove methods lock on this instance.
     /// </summary>

@@ -15,6 +15,18 @@ namespace TAPI_Modem
     public interface _cTapi
     {
         /// <summary>
+        /// Zero-based index of the phone device that the phone methods act on.
+        /// </summary>
+        [DispId(0x68030000)]
+        int PhoneIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; }
+        
+        /// <summary>
+        /// Zero-based index of the line device that the line methods act on.
+        /// </summary>
+        [DispId(0x68030001)]
+        int LineIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; }
+        
+        /// <summary>
         /// ErrorNumber is passed by reference as a VARIANT, so the caller must hand in a boxed
         /// value in a local object variable; the component may replace it on return.
         /// </summary>
@@ -193,5 +205,15 @@ namespace TAPI_Modem
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [DispId(0x6003002f)]
         bool CloseOpenedHandle([In] int lHandle);
+    }
+    
+    /// <summary>
+    /// The component's coclass interface: the members of _cTapi and the events of __cTapi.
+    /// </summary>
+    [Guid("DD3B595F-FCA1-41BC-80EE-C3A9E0567C7E")]
+    [CoClass(typeof(cTapiClass))]
+    [ComImport()]
+    public interface cTapi : _cTapi, __cTapi_Event
+    {
     }
 }

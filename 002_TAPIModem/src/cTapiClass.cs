@@ -15,6 +15,12 @@ namespace TAPI_Modem
     [ComImport()]
     public class cTapiClass : _cTapi, cTapi, __cTapi_Event
     {
+        [DispId(0x68030000)]
+        public virtual extern int PhoneIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; }
+        
+        [DispId(0x68030001)]
+        public virtual extern int LineIndex { [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] get; [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)] set; }
+        
         /// <summary>
         /// Every member below repeats the DispId and marshalling of the matching _cTapi member; if
         /// one side changes, the other has to change with it, or calls made through the class and
@@ -183,5 +189,65 @@ namespace TAPI_Modem
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [DispId(0x6003002f)]
         public virtual extern bool CloseOpenedHandle([In] int lHandle);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_ProcNumber(__cTapi_ProcNumberEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_ProcNumber(__cTapi_ProcNumberEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_Dialing(__cTapi_DialingEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_Dialing(__cTapi_DialingEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_IncomingCall(__cTapi_IncomingCallEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_IncomingCall(__cTapi_IncomingCallEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_Ring(__cTapi_RingEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_Ring(__cTapi_RingEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_Connected(__cTapi_ConnectedEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_Connected(__cTapi_ConnectedEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_CallerID(__cTapi_CallerIDEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_CallerID(__cTapi_CallerIDEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_MonitorDigit(__cTapi_MonitorDigitEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_MonitorDigit(__cTapi_MonitorDigitEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_DoneGenerateDigits(__cTapi_DoneGenerateDigitsEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_DoneGenerateDigits(__cTapi_DoneGenerateDigitsEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_Disconnected(__cTapi_DisconnectedEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_Disconnected(__cTapi_DisconnectedEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void add_Idle(__cTapi_IdleEventHandler handler);
+        
+        [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
+        public virtual extern void remove_Idle(__cTapi_IdleEventHandler handler);
     }
 }

@@ -228,7 +228,7 @@ Public Class frmMain
         ' With nothing selected in cboLineID, no case matches and an empty line is logged.
         Select Case cboLineID.SelectedIndex
             Case 0
-                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.DEVICECLASS_WAVEINOUT)
+                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.WAVEINOUT)
                 ' lineGetID returns text, and it is compared as a number here. A positive value is
                 ' taken as the device ID, and anything else as an error code.
                 If DeviceID > 0 Then
@@ -238,7 +238,7 @@ Public Class frmMain
                 End If
 
             Case 1
-                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.DEVICECLASS_WAVEIN)
+                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.WAVEIN)
                 If DeviceID > 0 Then
                     DeviceID = "WAVEIN: " & DeviceID
                 Else
@@ -246,7 +246,7 @@ Public Class frmMain
                 End If
 
             Case 2
-                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.DEVICECLASS_WAVEOUT)
+                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.WAVEOUT)
                 If DeviceID > 0 Then
                     DeviceID = "WAVEOUT: " & DeviceID
                 Else
@@ -254,7 +254,7 @@ Public Class frmMain
                 End If
 
             Case 3
-                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.DEVICECLASS_COMM)
+                DeviceID = AxcTapi1.lineGetID(TAPI_Modem.DEVICECLASS.COMMDATA)
                 If DeviceID > 0 Then
                     DeviceID = "COMMDATA: " & DeviceID
                 Else

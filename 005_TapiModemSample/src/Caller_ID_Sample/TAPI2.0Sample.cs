@@ -274,6 +274,13 @@ namespace Caller_ID_Sample
 			this.axcCallerID1.OcxState = ((System.Windows.Forms.AxHost.State) (resources.GetObject("axcCallerID1.OcxState")));
 			this.axcCallerID1.Size = new System.Drawing.Size(40, 40);
 			this.axcCallerID1.TabIndex = 0;
+			this.axcCallerID1.Idle += new System.EventHandler(this.axcCallerID1_Idle);
+			this.axcCallerID1.Disconnected += new System.EventHandler(this.axcCallerID1_Disconnected);
+			this.axcCallerID1.CallerID += new AxCaller_ID_ActiveX.__cCallerID_CallerIDEventHandler(this.axcCallerID1_CallerID);
+			this.axcCallerID1.Connected += new System.EventHandler(this.axcCallerID1_Connected);
+			this.axcCallerID1.Ring += new AxCaller_ID_ActiveX.__cCallerID_RingEventHandler(this.axcCallerID1_Ring);
+			this.axcCallerID1.IncomingCall += new System.EventHandler(this.axcCallerID1_IncomingCall);
+			this.axcCallerID1.ProcNumber += new AxCaller_ID_ActiveX.__cCallerID_ProcNumberEventHandler(this.axcCallerID1_ProcNumber);
 			// 
 			// frmMain
 			// 
