@@ -6,13 +6,13 @@ namespace AxCaller_ID_ActiveX {
     [System.Windows.Forms.AxHost.ClsidAttribute("{105f7059-ba99-4a39-846c-381cb9ccf784}")]
     [System.ComponentModel.DefaultEventAttribute("ProcNumber")]
     [System.ComponentModel.DesignTimeVisibleAttribute(true)]
-    public class AxcCallerID : System.Windows.Forms.AxHost {
+    public class AxcCallerID : AxHost {
         
         private Caller_ID_ActiveX._cCallerID ocx;
         
         private AxcCallerIDEventMulticaster eventMulticaster;
         
-        private System.Windows.Forms.AxHost.ConnectionPointCookie cookie;
+        private AxHost.ConnectionPointCookie cookie;
         
         private System.EventHandler AxcCallerIDEvent_onIdle;
         
@@ -302,7 +302,7 @@ namespace AxCaller_ID_ActiveX {
                 this.eventMulticaster = new AxcCallerIDEventMulticaster(this);
                 // The multicaster must exist before the cookie is created, because the control may
                 // call back through it as soon as the connection point is advised.
-                this.cookie = new System.Windows.Forms.AxHost.ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(Caller_ID_ActiveX.__cCallerID));
+                this.cookie = new AxHost.ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(Caller_ID_ActiveX.__cCallerID));
             }
             catch (System.Exception ) {
             }
