@@ -2,7 +2,8 @@
 // ContainingControl, CreateHandle, OnHandleCreated, SetVisibleCore, ProcessMnemonic, GetOcx,
 // ConnectionPointCookie and finalizer throw). The hosts derive from AxTAPI_Modem.AxHost and
 // AxCaller_ID_ActiveX.AxHost below; when the host's handle is due, the control stand-in whose Guid is
-// the CLSID is created, then AttachInterfaces and CreateSink run as on Windows.
+// the CLSID is created, then AttachInterfaces and CreateSink run as on Windows, and the far end of the
+// lines starts listening to the program's standard input.
 using System;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;
@@ -29,6 +30,7 @@ namespace Stubs
             if (ocx != null)
                 return;
             ocx = TelephonyControl.Create(clsid);
+            Telephony.ListenToFarEnd();
             AttachInterfaces();
             CreateSink();
         }

@@ -75,12 +75,21 @@ namespace Stubs
                 return (int)TapiError.LINEERR_INIFILECORRUPT;
             if (!sessions.Contains(control))
                 sessions.Add(control);
-            if (farEnd == null)
-            {
-                farEnd = new Thread(() => { string command; while ((command = Console.In.ReadLine()) != null) FarEnd(command); }) { IsBackground = true };
-                farEnd.Start();
-            }
             return 0;
+        }
+
+        /// <summary>Starts (once) taking the far end's commands from the program's standard input.</summary>
+        public static Thread ListenToFarEnd()
+        {
+            lock (Sync)
+            {
+                if (farEnd == null)
+                {
+                    farEnd = new Thread(() => { string command; while ((command = Console.In.ReadLine()) != null) FarEnd(command); }) { IsBackground = true };
+                    farEnd.Start();
+                }
+                return farEnd;
+            }
         }
 
         internal static void Shutdown(TelephonyControl control) => sessions.Remove(control);
