@@ -26,13 +26,7 @@ namespace Stubs
 
         public int LineSetCallPrivilege(LINECALLPRIVILEGE CallPrivilege) => LineSetCallPrivilege((int)CallPrivilege);
 
-        public int LineGetDevDetails(ref LineDevCap DeviceType)
-        {
-            object cap = DeviceType;
-            int result = LineGetDevDetails(ref cap);
-            DeviceType = (LineDevCap)cap;
-            return result;
-        }
+        public int LineGetDevDetails(ref LineDevCap DeviceType) => LineGetDevDetails<LineDevCap>(ref DeviceType);
 
         public void add_ProcNumber(__cCallerID_ProcNumberEventHandler value) => Events<__cCallerID_Event>().add_ProcNumber(value);
 

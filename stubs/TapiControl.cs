@@ -34,13 +34,7 @@ namespace Stubs
         public int LineConfigDialog(string LineIndex) =>
             int.TryParse(LineIndex, out int index) ? LineConfigDialog(index) : (int)TapiError.LINEERR_BADDEVICEID;
 
-        public int LineGetDevDetails(ref LineDevCap DeviceType)
-        {
-            object cap = DeviceType;
-            int result = LineGetDevDetails(ref cap);
-            DeviceType = (LineDevCap)cap;
-            return result;
-        }
+        public int LineGetDevDetails(ref LineDevCap DeviceType) => LineGetDevDetails<LineDevCap>(ref DeviceType);
 
         public int LineMakeCall(string Number)
         {
@@ -78,12 +72,7 @@ namespace Stubs
         public int LineMonitorDigits(bool Status)
         {
             lock (Telephony.Sync)
-            {
-                int result = CheckCall();
-                if (result == 0)
-                    Monitoring = Status;
-                return result;
-            }
+                return Then(CheckCall(), () => Monitoring = Status);
         }
 
         public int lineHold() => MoveCall(CallState.Connected, CallState.OnHold);
@@ -93,12 +82,7 @@ namespace Stubs
         int MoveCall(CallState from, CallState to)
         {
             lock (Telephony.Sync)
-            {
-                int result = CheckCall(from);
-                if (result == 0)
-                    OpenLine.Call.State = to;
-                return result;
-            }
+                return Then(CheckCall(from), () => OpenLine.Call.State = to);
         }
 
         /// <summary>Hands the call to the program of that name in the working folder, keeping a monitor's privilege.</summary>
@@ -163,7 +147,7 @@ namespace Stubs
             }
         }
 
-        public int PhoneClose() => CheckPhone(() => phone = null);
+        public int PhoneClose() => Then(CheckPhone(), () => phone = null);
 
         public bool IsPhoneOpen() => phone != null;
 
@@ -176,17 +160,10 @@ namespace Stubs
             return 0;
         }
 
-        public int PhoneSetHookSwitch(PHONEHOOKSWITCHDEV dwHookSwitchDevs, PHONEHOOKSWITCHMODE dwHookSwitchMode) => CheckPhone(() => { });
+        public int PhoneSetHookSwitch(PHONEHOOKSWITCHDEV dwHookSwitchDevs, PHONEHOOKSWITCHMODE dwHookSwitchMode) => CheckPhone();
 
-        int CheckPhone(Action then)
-        {
-            if (!phoneInitialized)
-                return (int)TapiError.PHONEERR_UNINITIALIZED;
-            if (phone == null)
-                return (int)TapiError.PHONEERR_INVALPHONEHANDLE;
-            then();
-            return 0;
-        }
+        int CheckPhone() =>
+            (int)(!phoneInitialized ? TapiError.PHONEERR_UNINITIALIZED : phone == null ? TapiError.PHONEERR_INVALPHONEHANDLE : TapiError.SUCCESS);
 
         public void add_ProcNumber(__cTapi_ProcNumberEventHandler handler) => Events<__cTapi_Event>().add_ProcNumber(handler);
 

@@ -39,7 +39,7 @@ namespace Stubs
 
     public enum CallState { Offering, Dialing, Connected, OnHold }
 
-    public sealed class Call
+    sealed class Call
     {
         public CallState State;
         public string Number, Name;
@@ -47,7 +47,7 @@ namespace Stubs
     }
 
     /// <summary>One line device of the settings file, with the call on it, if any.</summary>
-    public sealed class Line
+    sealed class Line
     {
         public string Name, CommPort;
         public int MaxRate, Media, WaveId;
@@ -60,8 +60,8 @@ namespace Stubs
     {
         /// <summary>Where the settings are read from; a missing or unreadable file fails LineInitialize.</summary>
         public static string SettingsPath = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "telephony.ini");
-        public static string CountryCode = "", CityCode = "";
-        public static readonly List<Line> Lines = new List<Line>();
+        internal static string CountryCode = "", CityCode = "";
+        internal static readonly List<Line> Lines = new List<Line>();
         internal static readonly object Sync = new object();
         static readonly List<TelephonyControl> sessions = new List<TelephonyControl>();
         static readonly Dictionary<int, string> handles = new Dictionary<int, string>();

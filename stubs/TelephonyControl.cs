@@ -78,9 +78,7 @@ namespace Stubs
 
         public void Dispose()
         {
-            lock (Telephony.Sync)
-                if (initialized)
-                    LineShutdown();
+            LineShutdown();
         }
 
         public string GetCountryCode()
@@ -125,19 +123,21 @@ namespace Stubs
         }
 
         /// <summary>Fills either library's LineDevCap with the details of the line at LineIndex.</summary>
-        protected int LineGetDevDetails(ref object cap)
+        protected int LineGetDevDetails<T>(ref T deviceType)
         {
             lock (Telephony.Sync)
             {
-                var line = Telephony.At(LineIndex);
-                if (!initialized || line == null)
-                    return (int)(initialized ? TapiError.LINEERR_BADDEVICEID : TapiError.LINEERR_UNINITIALIZED);
+                int result = CheckDevice(LineIndex, out Line line);
+                if (result != 0)
+                    return result;
+                object cap = deviceType;
                 short voice = (short)(line.Has(4) ? 1 : 0);
                 foreach (var field in new (string, object)[] {
                     ("MediaUnknown", (short)0), ("MediaInteractivevoice", voice), ("MediaAutomatedvoice", (short)(line.Has(8) ? 1 : 0)),
                     ("MediaDatamodem", (short)(line.Has(16) ? 1 : 0)), ("MediaG3fax", (short)0), ("TapiCapability", (short)1),
                     ("DeviceName", line.Name), ("MaxRate", line.MaxRate), ("Voice", voice), ("MonitorDigits", voice), ("GenerateDigits", voice) })
                     cap.GetType().GetField(field.Item1).SetValue(cap, field.Item2);
+                deviceType = (T)cap;
                 return 0;
             }
         }
@@ -146,9 +146,9 @@ namespace Stubs
         {
             lock (Telephony.Sync)
             {
-                var line = Telephony.At(LineIndex);
-                if (!initialized || line == null)
-                    return (int)(initialized ? TapiError.LINEERR_BADDEVICEID : TapiError.LINEERR_UNINITIALIZED);
+                int result = CheckDevice(LineIndex, out Line line);
+                if (result != 0)
+                    return result;
                 if (!line.Has(mediaMode))
                     return (int)TapiError.LINEERR_INVALMEDIAMODE;
                 OpenLine = line;
@@ -156,6 +156,21 @@ namespace Stubs
                 Monitoring = false;
                 return 0;
             }
+        }
+
+        /// <summary>UNINITIALIZED before LineInitialize, BADDEVICEID for an index with no line, else 0.</summary>
+        int CheckDevice(int index, out Line line)
+        {
+            line = Telephony.At(index);
+            return (int)(!initialized ? TapiError.LINEERR_UNINITIALIZED : line == null ? TapiError.LINEERR_BADDEVICEID : TapiError.SUCCESS);
+        }
+
+        /// <summary>Does what a call asks when its checks gave 0; returns their result.</summary>
+        protected static int Then(int result, Action action)
+        {
+            if (result == 0)
+                action();
+            return result;
         }
 
         /// <summary>UNINITIALIZED before LineInitialize, INVALLINEHANDLE with no open line, else 0.</summary>
@@ -176,12 +191,7 @@ namespace Stubs
         public int LineClose()
         {
             lock (Telephony.Sync)
-            {
-                int result = CheckLine();
-                if (result == 0)
-                    OpenLine = null;
-                return result;
-            }
+                return Then(CheckLine(), () => OpenLine = null);
         }
 
         public int LineAnswer()
@@ -221,12 +231,7 @@ namespace Stubs
         protected int LineSetCallPrivilege(int callPrivilege)
         {
             lock (Telephony.Sync)
-            {
-                int result = CheckCall();
-                if (result == 0)
-                    privilege = callPrivilege;
-                return result;
-            }
+                return Then(CheckCall(), () => privilege = callPrivilege);
         }
 
         public bool IsLineOpen() => OpenLine != null;
@@ -242,14 +247,10 @@ namespace Stubs
         public int LineConfigDialog(int lineIndex)
         {
             Line line;
+            int result;
             lock (Telephony.Sync)
-            {
-                line = Telephony.At(lineIndex);
-                if (!initialized || line == null)
-                    return (int)(initialized ? TapiError.LINEERR_BADDEVICEID : TapiError.LINEERR_UNINITIALIZED);
-            }
-            Dialogs.Configure(line);
-            return 0;
+                result = CheckDevice(lineIndex, out line);
+            return Then(result, () => Dialogs.Configure(line));
         }
 
         /// <summary>The name of a code; it may come boxed as int, long or string.</summary>

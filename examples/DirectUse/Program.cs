@@ -30,7 +30,7 @@ static class Program
         callerId.add_Connected(() => Console.WriteLine("caller-ID: Connected"));
         callerId.add_Disconnected(() => Console.WriteLine("caller-ID: Disconnected"));
         callerId.add_Idle(() => Console.WriteLine("caller-ID: Idle"));
-        callerId.add_ProcNumber((request, result) => Console.WriteLine("caller-ID: ProcNumber " + request + ", " + result));
+        callerId.add_ProcNumber((request, code) => Console.WriteLine("caller-ID: ProcNumber " + request + ", " + code));
         callerId.LineIndex = 0;
         Console.WriteLine("caller-ID LineOpen: " + callerId.GetTapiStrError(callerId.LineOpen(Caller_ID_ActiveX.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, Caller_ID_ActiveX.LINEMEDIAMODE.LINEMEDIAMODE_DATAMODEM)));
 
