@@ -208,7 +208,7 @@ namespace Caller_ID_ActiveX {
             try {
                 // This count is taken before removal, so a value of 1 means the sink being removed
                 // is the last one of any event type.
-                int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                int tmp_iEventSinkCount = ((this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count);
                 int tmp_iSinkIndx = 0;
                 if ((0 < tmp_iEventSinkCount)) {
                     do  {
@@ -270,7 +270,7 @@ namespace Caller_ID_ActiveX {
         public void remove_Disconnected(Caller_ID_ActiveX.__cCallerID_DisconnectedEventHandler value) {
             System.Threading.Monitor.Enter(this);
             try {
-                int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                int tmp_iEventSinkCount = ((this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count);
                 int tmp_iSinkIndx = 0;
                 if ((0 < tmp_iEventSinkCount)) {
                     do  {
@@ -323,7 +323,7 @@ namespace Caller_ID_ActiveX {
         public void remove_CallerID(Caller_ID_ActiveX.__cCallerID_CallerIDEventHandler value) {
             System.Threading.Monitor.Enter(this);
             try {
-                int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                int tmp_iEventSinkCount = ((this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count);
                 int tmp_iSinkIndx = 0;
                 if ((0 < tmp_iEventSinkCount)) {
                     do  {
@@ -376,7 +376,7 @@ namespace Caller_ID_ActiveX {
         public void remove_Connected(Caller_ID_ActiveX.__cCallerID_ConnectedEventHandler value) {
             System.Threading.Monitor.Enter(this);
             try {
-                int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                int tmp_iEventSinkCount = ((this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count);
                 int tmp_iSinkIndx = 0;
                 if ((0 < tmp_iEventSinkCount)) {
                     do  {
@@ -429,7 +429,7 @@ namespace Caller_ID_ActiveX {
         public void remove_Ring(Caller_ID_ActiveX.__cCallerID_RingEventHandler value) {
             System.Threading.Monitor.Enter(this);
             try {
-                int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                int tmp_iEventSinkCount = ((this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count);
                 int tmp_iSinkIndx = 0;
                 if ((0 < tmp_iEventSinkCount)) {
                     do  {
@@ -482,7 +482,7 @@ namespace Caller_ID_ActiveX {
         public void remove_IncomingCall(Caller_ID_ActiveX.__cCallerID_IncomingCallEventHandler value) {
             System.Threading.Monitor.Enter(this);
             try {
-                int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                int tmp_iEventSinkCount = ((this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count);
                 int tmp_iSinkIndx = 0;
                 if ((0 < tmp_iEventSinkCount)) {
                     do  {
@@ -535,7 +535,7 @@ namespace Caller_ID_ActiveX {
         public void remove_ProcNumber(Caller_ID_ActiveX.__cCallerID_ProcNumberEventHandler value) {
             System.Threading.Monitor.Enter(this);
             try {
-                int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                int tmp_iEventSinkCount = ((this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count);
                 int tmp_iSinkIndx = 0;
                 if ((0 < tmp_iEventSinkCount)) {
                     do  {
@@ -567,6 +567,29 @@ namespace Caller_ID_ActiveX {
         /// </summary>
         public __cCallerID_EventProvider(object Container) {
             this.m_ConnectionPointContainer = ((System.Runtime.InteropServices.UCOMIConnectionPointContainer)(Container));
+        }
+        
+        /// <summary>
+        /// Unadvises every sink still in the list and releases the connection point, so no
+        /// handler is called afterwards.
+        /// </summary>
+        ~__cCallerID_EventProvider() {
+            System.Threading.Monitor.Enter(this);
+            try {
+                if ((this.m_ConnectionPoint != null)) {
+                    int tmp_iEventSinkCount = this.m_aEventSinkHelpers.Count;
+                    for (int tmp_iSinkIndx = 0; (tmp_iSinkIndx < tmp_iEventSinkCount); tmp_iSinkIndx = (tmp_iSinkIndx + 1)) {
+                        Caller_ID_ActiveX.__cCallerID_SinkHelper tmp_SinkHelper = ((Caller_ID_ActiveX.__cCallerID_SinkHelper)(this.m_aEventSinkHelpers[tmp_iSinkIndx]));
+                        this.m_ConnectionPoint.Unadvise(tmp_SinkHelper.m_dwCookie);
+                    }
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                }
+            }
+            catch (System.Exception) {
+            }
+            finally {
+                System.Threading.Monitor.Exit(this);
+            }
         }
         
         /// <summary>

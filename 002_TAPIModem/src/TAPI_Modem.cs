@@ -417,9 +417,9 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                // Requires a prior add: the list is null before any add and after the last
-                // removal, and reading Count on it then throws NullReferenceException.
-                int count = this.m_aEventSinkHelpers.Count;
+                // The list is null before any add and after the last removal; nothing is removed
+                // then.
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -482,7 +482,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -540,7 +540,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -598,7 +598,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -656,7 +656,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -714,7 +714,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -772,7 +772,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -830,7 +830,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -888,7 +888,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -946,7 +946,7 @@ namespace TAPI_Modem
             Monitor.Enter(this);
             try
             {
-                int count = this.m_aEventSinkHelpers.Count;
+                int count = (this.m_aEventSinkHelpers == null) ? 0 : this.m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
@@ -964,6 +964,35 @@ namespace TAPI_Modem
                     }
                     break;
                 }
+            }
+            finally
+            {
+                Monitor.Exit(this);
+            }
+            return;
+        }
+        /// <summary>
+        /// Unadvises every helper still in the list and releases the connection point, so no
+        /// handler is called afterwards.
+        /// </summary>
+        ~__cTapi_EventProvider()
+        {
+            Monitor.Enter(this);
+            try
+            {
+                if (this.m_ConnectionPoint != null)
+                {
+                    int count = this.m_aEventSinkHelpers.Count;
+                    for (int index = 0; index < count; index++)
+                    {
+                        __cTapi_SinkHelper helper = (__cTapi_SinkHelper)(this.m_aEventSinkHelpers[index]);
+                        this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                }
+            }
+            catch (Exception)
+            {
             }
             finally
             {

@@ -28,6 +28,7 @@ namespace CSharp.Tests
             int first = 0, second = 0;
             string caller = null;
             __cCallerID_RingEventHandler one = n => Interlocked.Increment(ref first);
+            control.remove_Ring(one);
             control.add_Ring(one);
             control.add_Ring(one);
             control.add_Ring(n => Interlocked.Increment(ref second));
@@ -57,6 +58,7 @@ namespace CSharp.Tests
             Assert.Equal(0, control.LineOpen(TAPI_Modem.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, TAPI_Modem.LINEMEDIAMODE.LINEMEDIAMODE_AUTOMATEDVOICE));
             int first = 0, second = 0;
             __cTapi_MonitorDigitEventHandler one = d => Interlocked.Increment(ref first);
+            control.remove_MonitorDigit(one);
             control.add_MonitorDigit(one);
             control.add_MonitorDigit(d => Interlocked.Increment(ref second));
             control.LineMakeCall("5550100");
@@ -72,5 +74,38 @@ namespace CSharp.Tests
             Telephony.FarEnd("hangup 0");
             control.DeInit();
         }
+
+        [Fact]
+        public void DisposedEventProvidersStopTheirHandlers()
+        {
+            var callerId = Create<cCallerID>();
+            var modem = Create<cTapi>();
+            callerId.Init("Trial Mode.");
+            modem.Init("Trial Mode.");
+            callerId.LineInitialize();
+            modem.LineInitialize();
+            callerId.LineIndex = modem.LineIndex = 0;
+            callerId.LineOpen(Caller_ID_ActiveX.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, Caller_ID_ActiveX.LINEMEDIAMODE.LINEMEDIAMODE_DATAMODEM);
+            modem.LineOpen(TAPI_Modem.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, TAPI_Modem.LINEMEDIAMODE.LINEMEDIAMODE_AUTOMATEDVOICE);
+            int rings = 0, callers = 0;
+            var callerIdEvents = Provider<__cCallerID_Event>(callerId);
+            var modemEvents = Provider<__cTapi_Event>(modem);
+            callerIdEvents.add_Ring(n => Interlocked.Increment(ref rings));
+            modemEvents.add_Ring(n => Interlocked.Increment(ref rings));
+            ((IDisposable)callerIdEvents).Dispose();
+            ((IDisposable)modemEvents).Dispose();
+            callerId.add_CallerID((name, number) => Interlocked.Increment(ref callers));
+            modem.add_CallerID((name, number) => Interlocked.Increment(ref callers));
+            Telephony.FarEnd("call 0 5551234 John Smith");
+            Assert.True(SpinWait.SpinUntil(() => Volatile.Read(ref callers) == 2, 5000));
+            Assert.Equal(0, rings);
+            Telephony.FarEnd("hangup 0");
+            callerId.DeInit();
+            modem.DeInit();
+        }
+
+        /// <summary>The provider the runtime would create for a second client of the control.</summary>
+        static T Provider<T>(object control) =>
+            (T)Activator.CreateInstance(((ComEventInterfaceAttribute)typeof(T).GetCustomAttributes(typeof(ComEventInterfaceAttribute), false)[0]).EventProvider, control);
     }
 }
