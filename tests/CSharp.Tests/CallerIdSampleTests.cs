@@ -92,6 +92,8 @@ namespace CSharp.Tests
             Ui.WaitFor(form.txtResults, ":Close Voice Modem is success.", ":Shutdown Voice Modem is success.");
             Click(form.cmdOff);
             Ui.WaitFor(form.txtResults, ":LineClose Error:Voice Modem (LINEERR_UNINITIALIZED)", ":LineShutdown Error:Voice Modem (LINEERR_UNINITIALIZED)");
+            Click(form.cmdOn);
+            Assert.EndsWith(":LineOpen Voice Modem success.\r\n", form.txtResults.Text);
         }
 
         [Fact]

@@ -33,6 +33,20 @@ Public Class CallerIdSampleTests
     End Sub
 
     <Fact>
+    Public Sub WithNoLinesOnAnswerAndOffLogTheirErrors()
+        form.Dispose()
+        WithNoLines(
+            Sub()
+                Dim empty = ShowForm(Function() New frmMain())
+                Click(empty.cmdOn)
+                Click(empty.cmdAnswer)
+                Click(empty.cmdOff)
+                WaitFor(empty.txtResults, ":Error open: (LINEERR_BADDEVICEID)", "::LineAnswer Error: (LINEERR_INVALLINEHANDLE)", ":LineClose Error: (LINEERR_INVALLINEHANDLE)", ":Shutdown  is success.")
+                empty.Dispose()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LineInfoShowsTheSelectedLineAndItsState()
         Click(form.cmdOn)
         Click(form.cmdLineInfo)
@@ -44,6 +58,9 @@ Public Class CallerIdSampleTests
         Assert.Equal("Dialing Properties", Modal(Sub() Click(form.cmdLocProp), TypeInto("Country code", "44")))
         Click(form.cmdLocInfo)
         WaitFor(form.txtResults, "Local country Code:44" & vbCrLf, "Local city Code:212" & vbCrLf)
+        form.txtResults.Text = ""
+        Click(form.cmdLocInfo)
+        Assert.StartsWith("Local country Code:44" & vbCrLf, form.txtResults.Text)
     End Sub
 
     <Fact>
@@ -70,6 +87,8 @@ Public Class CallerIdSampleTests
         Click(form.cmdOn)
         Click(form.cmdOff)
         WaitFor(form.txtResults, ":Close Voice Modem is success.", ":Shutdown Voice Modem is success.")
+        Click(form.cmdOn)
+        Assert.EndsWith(":LineOpen Voice Modem success." & vbCrLf, form.txtResults.Text)
     End Sub
 
     <Fact>

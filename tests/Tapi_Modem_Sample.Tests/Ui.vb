@@ -60,6 +60,19 @@ Public Module Ui
         Return seen
     End Function
 
+    ''' <summary>Runs act while TAPI's settings hold the dialing location and no line.</summary>
+    Public Sub WithNoLines(act As Action)
+        Dim path = Stubs.Telephony.SettingsPath
+        Stubs.Telephony.SettingsPath = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(Stubs.Telephony.SettingsPath, "location=1,212")
+        Try
+            act()
+        Finally
+            IO.File.Delete(Stubs.Telephony.SettingsPath)
+            Stubs.Telephony.SettingsPath = path
+        End Try
+    End Sub
+
     Public Sub CloseModal(shown As Form)
         shown.Close()
     End Sub

@@ -25,6 +25,8 @@ namespace Caller_ID_Sample
         private System.Windows.Forms.GroupBox groupBox1;
         private AxCaller_ID_ActiveX.AxcCallerID axcCallerID1;
 		private System.ComponentModel.Container components = null;
+		// Set by OFF, whose LineShutdown ends the TAPI session that ON opens the line in.
+		private bool tapiShutDown = false;
 			
 		//is to realize this class singleton mode
 		protected static frmMain _InstancePtr = null;
@@ -433,6 +435,8 @@ namespace Caller_ID_Sample
 			// Click the command button to open port.
 			// Due to different one can open the port only after TAPI device is selected
 			axcCallerID1.LineIndex = Combo1.SelectedIndex;
+			if (tapiShutDown)
+				tapiShutDown = axcCallerID1.LineInitialize() != 0;
             // Opens the selected line as owner in data-modem media mode, and the failure text
             // names that mode.
             int res = axcCallerID1.LineOpen(Caller_ID_ActiveX.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, Caller_ID_ActiveX.LINEMEDIAMODE.LINEMEDIAMODE_DATAMODEM);
@@ -461,6 +465,7 @@ namespace Caller_ID_Sample
 			// Shutdown runs whether or not LineClose succeeded, and each result is logged on its
 			// own.
 			res = axcCallerID1.LineShutdown();
+			tapiShutDown = true;
 			if (res != 0)
 			{
 				txtResults.Text = txtResults.Text + Now() + ":LineShutdown Error:" + Combo1.Text + " (" + axcCallerID1.GetTapiStrError(res) + ")\r\n";
@@ -509,6 +514,8 @@ namespace Caller_ID_Sample
 		{
 			//Implement the chaining caller id 
 			txtResults.Text = txtResults.Text + Now() + ":Caller name:" + e.callerName + " Caller number:" + e.callerNumber + " in line index: " + axcCallerID1.LineIndex + "\r\n";
+			lblCallerNameVal.Text = e.callerName;
+			lblCallerNumberVal.Text = e.callerNumber;
 		}
 
 		private void axcCallerID1_Connected(object sender, System.EventArgs e)

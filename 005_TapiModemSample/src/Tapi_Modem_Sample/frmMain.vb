@@ -1,6 +1,9 @@
 Namespace Tapi_Modem_Sample
 Public Class frmMain
 
+    ' Set by OFF, whose LineShutdown ends the TAPI session that ON opens the line in.
+    Private tapiShutDown As Boolean
+
     Public Sub New()
         MyBase.New()
 
@@ -41,7 +44,7 @@ Public Class frmMain
         'select the first item
         If Combo1.Items.Count > 0 Then
             ' With no lines the list stays empty and SelectedIndex stays -1. The handlers below
-            ' read Combo1.Items(SelectedIndex) and assume a selection.
+            ' then log an empty line name.
             Combo1.SelectedIndex = 0
         End If
 
@@ -57,15 +60,16 @@ Public Class frmMain
         Dim res As Long
         'set the port to open
         AxcCallerID1.LineIndex = Combo1.SelectedIndex
+        If tapiShutDown Then tapiShutDown = AxcCallerID1.LineInitialize <> 0
 
         'open with Owner mode and data modem media
         res = AxcCallerID1.LineOpen(Caller_ID_ActiveX.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, Caller_ID_ActiveX.LINEMEDIAMODE.LINEMEDIAMODE_DATAMODEM)
 
 
         If res <> 0 Then
-            txtResults.Text = txtResults.Text + Now + ":Error open:" & Combo1.Items(Combo1.SelectedIndex) & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
+            txtResults.Text = txtResults.Text + Now + ":Error open:" & Combo1.SelectedItem & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
         Else
-            txtResults.Text = txtResults.Text + Now + ":LineOpen " & Combo1.Items(Combo1.SelectedIndex) & " success." + Chr(13) + Chr(10)
+            txtResults.Text = txtResults.Text + Now + ":LineOpen " & Combo1.SelectedItem & " success." + Chr(13) + Chr(10)
         End If
 
     End Sub
@@ -78,15 +82,16 @@ Public Class frmMain
         Dim res As Long
         res = AxcCallerID1.LineClose
         If res <> 0 Then
-            txtResults.Text = txtResults.Text + Now + ":LineClose Error:" & Combo1.Items(Combo1.SelectedIndex) & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
+            txtResults.Text = txtResults.Text + Now + ":LineClose Error:" & Combo1.SelectedItem & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
         Else
-            txtResults.Text = txtResults.Text + Now + ":Close " & Combo1.Items(Combo1.SelectedIndex) & " is success." + Chr(13) + Chr(10)
+            txtResults.Text = txtResults.Text + Now + ":Close " & Combo1.SelectedItem & " is success." + Chr(13) + Chr(10)
         End If
         res = AxcCallerID1.LineShutdown
+        tapiShutDown = True
         If res <> 0 Then
-            txtResults.Text = txtResults.Text + Now + ":LineShutdown Error:" & Combo1.Items(Combo1.SelectedIndex) & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
+            txtResults.Text = txtResults.Text + Now + ":LineShutdown Error:" & Combo1.SelectedItem & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
         Else
-            txtResults.Text = txtResults.Text + Now + ":Shutdown " & Combo1.Items(Combo1.SelectedIndex) & " is success." + Chr(13) + Chr(10)
+            txtResults.Text = txtResults.Text + Now + ":Shutdown " & Combo1.SelectedItem & " is success." + Chr(13) + Chr(10)
         End If
 
     End Sub
@@ -143,7 +148,7 @@ Public Class frmMain
         ' Only a negative result is an error here. Zero and positive values count as success,
         ' unlike the zero check after LineOpen.
         If res < 0 Then
-            txtResults.Text = txtResults.Text + Now + "::LineAnswer Error:" & Combo1.Items(Combo1.SelectedIndex) & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
+            txtResults.Text = txtResults.Text + Now + "::LineAnswer Error:" & Combo1.SelectedItem & " (" & AxcCallerID1.GetTapiStrError(res) & ")" + Chr(13) + Chr(10)
         Else
             txtResults.Text = txtResults.Text + Now + "::LineAnswer:Success." + Chr(13) + Chr(10)
         End If
@@ -198,7 +203,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub txtResults_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtResults.TextChanged
         txtResults.SelectionLength = 0
-        txtResults.SelectionStart = Len(txtResults.Text) - 1
+        txtResults.SelectionStart = Math.Max(0, Len(txtResults.Text) - 1)
         txtResults.ScrollToCaret()
     End Sub
 
