@@ -9,6 +9,9 @@ Imports TAPI_Modem
 ''' </summary>
 Public Class frmMain
 
+    ' Set by OFF, whose LineShutdown ends the TAPI session that ON opens the line in.
+    Private tapiShutDown As Boolean
+
     Public Sub New()
         MyBase.New()
 
@@ -44,22 +47,23 @@ Public Class frmMain
                 DataName = LineDev.DeviceName
                 Combo1.Items.Add(DataName)
             Next
-            ' Needs at least one listed line, because index 0 must exist.
-            Combo1.SelectedIndex = 0
+            ' Only with at least one listed line, because index 0 must exist.
+            If Combo1.Items.Count > 0 Then Combo1.SelectedIndex = 0
         End If
     End Sub
 
     Private Sub cmdOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOn.Click
         Dim lResult As Long
         AxcTapi1.LineIndex = Combo1.SelectedIndex
+        If tapiShutDown Then tapiShutDown = AxcTapi1.LineInitialize <> 0
         ' Owner privilege lets this application answer and drop calls on the line, not only watch
         ' them.
         lResult = AxcTapi1.LineOpen(LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, LINEMEDIAMODE.LINEMEDIAMODE_AUTOMATEDVOICE)
         If lResult <> 0 Then
 
-            txtResults.Text = txtResults.Text & Now & ":Error open:" & Combo1.Items.Item(Combo1.SelectedIndex) & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
+            txtResults.Text = txtResults.Text & Now & ":Error open:" & Combo1.SelectedItem & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
         Else
-            txtResults.Text = txtResults.Text & Now & ":LineOpen " & Combo1.Items.Item(Combo1.SelectedIndex) & " success." & vbCrLf
+            txtResults.Text = txtResults.Text & Now & ":LineOpen " & Combo1.SelectedItem & " success." & vbCrLf
         End If
 
     End Sub
@@ -71,16 +75,17 @@ Public Class frmMain
         lResult = AxcTapi1.LineClose()
         If lResult <> 0 Then
 
-            txtResults.Text = txtResults.Text & Now & ":LineClose Error:" & Combo1.Items.Item(Combo1.SelectedIndex) & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
+            txtResults.Text = txtResults.Text & Now & ":LineClose Error:" & Combo1.SelectedItem & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
         Else
-            txtResults.Text = txtResults.Text & Now & ":Close " & Combo1.Items.Item(Combo1.SelectedIndex) & " is success." & vbCrLf
+            txtResults.Text = txtResults.Text & Now & ":Close " & Combo1.SelectedItem & " is success." & vbCrLf
         End If
         lResult = AxcTapi1.LineShutdown()
+        tapiShutDown = True
         If lResult <> 0 Then
-            txtResults.Text = txtResults.Text & Now & ":LineShutdown Error:" & Combo1.Items.Item(Combo1.SelectedIndex) & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
+            txtResults.Text = txtResults.Text & Now & ":LineShutdown Error:" & Combo1.SelectedItem & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
 
         Else
-            txtResults.Text = txtResults.Text & Now & ":Shutdown " & Combo1.Items.Item(Combo1.SelectedIndex) & " is success." & vbCrLf
+            txtResults.Text = txtResults.Text & Now & ":Shutdown " & Combo1.SelectedItem & " is success." & vbCrLf
         End If
     End Sub
 
@@ -149,7 +154,7 @@ Public Class frmMain
         ' Each call reads its result differently. Here only a negative value counts as an error,
         ' so zero and positive values are logged as success.
         If lResult < 0 Then
-            txtResults.Text = txtResults.Text & Now & "::LineAnswer Error:" & Combo1.Items.Item(Combo1.SelectedIndex) & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
+            txtResults.Text = txtResults.Text & Now & "::LineAnswer Error:" & Combo1.SelectedItem & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
         Else
             txtResults.Text = txtResults.Text & Now & "::LineAnswer:Success." & vbCrLf
         End If
@@ -204,10 +209,9 @@ Public Class frmMain
     Private Sub cmdDial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDial.Click
         Dim lResult As Long
         lResult = AxcTapi1.LineMakeCall(txtPhoneNum.Text)
-        ' As with the drop, a positive result counts as success. On success this replaces the
-        ' whole log instead of appending to it.
+        ' As with the drop, a positive result counts as success.
         If lResult > 0 Then
-            txtResults.Text = "LineMakeCall to " & txtPhoneNum.Text & "  in:" & Combo1.Items.Item(Combo1.SelectedIndex) & vbCrLf
+            txtResults.Text = txtResults.Text & "LineMakeCall to " & txtPhoneNum.Text & "  in:" & Combo1.SelectedItem & vbCrLf
         Else
             txtResults.Text = txtResults.Text & Now & "::Make a call to : " & txtPhoneNum.Text & " error (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
         End If
@@ -217,7 +221,7 @@ Public Class frmMain
         Dim lResult As Long
         lResult = AxcTapi1.LineGenerateDigits(txtDigitsToGenerate.Text)
         If lResult <> 0 Then
-            txtResults.Text = txtResults.Text & Now & "::Generate Digits Error:" & Combo1.Items.Item(Combo1.SelectedIndex) & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
+            txtResults.Text = txtResults.Text & Now & "::Generate Digits Error:" & Combo1.SelectedItem & " (" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
         Else
             txtResults.Text = txtResults.Text & Now & "::Generate Digits " & txtDigitsToGenerate.Text & " is success." & vbCrLf
         End If
@@ -279,9 +283,9 @@ Public Class frmMain
         AxcTapi1.PhoneIndex = Combo1.SelectedIndex
         lResult = AxcTapi1.PhoneOpen()
         If lResult <> 0 Then
-            txtResults.Text = txtResults.Text & Now & "::Cannot open " & Combo1.Items.Item(Combo1.SelectedIndex) & " as a phone device(" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
+            txtResults.Text = txtResults.Text & Now & "::Cannot open " & Combo1.SelectedItem & " as a phone device(" & AxcTapi1.GetTapiStrError(lResult) & ")" & vbCrLf
         Else
-            txtResults.Text = txtResults.Text & Now & "::Open " & Combo1.Items.Item(Combo1.SelectedIndex) & " as a phone device success." & vbCrLf
+            txtResults.Text = txtResults.Text & Now & "::Open " & Combo1.SelectedItem & " as a phone device success." & vbCrLf
         End If
     End Sub
 
@@ -292,7 +296,7 @@ Public Class frmMain
         If lResult <> 0 Then
             txtResults.Text = txtResults.Text & (AxcTapi1.GetTapiStrError(lResult)) & vbCrLf
         Else
-            txtResults.Text = txtResults.Text & Now & "::Close " & Combo1.Items.Item(Combo1.SelectedIndex) & " as a phone device" & vbCrLf
+            txtResults.Text = txtResults.Text & Now & "::Close " & Combo1.SelectedItem & " as a phone device" & vbCrLf
         End If
 
     End Sub
@@ -303,7 +307,7 @@ Public Class frmMain
         If lResult <> 0 Then
             txtResults.Text = txtResults.Text & Now & "::Error PhoneSetHookSwitch:" & AxcTapi1.GetTapiStrError(lResult) & vbCrLf
         Else
-            txtResults.Text = txtResults.Text & Now & "::PhoneSetHookSwitch " & Combo1.Items.Item(Combo1.SelectedIndex) & vbCrLf
+            txtResults.Text = txtResults.Text & Now & "::PhoneSetHookSwitch " & Combo1.SelectedItem & vbCrLf
         End If
 
     End Sub
@@ -376,7 +380,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub txtResults_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtResults.TextChanged
         txtResults.SelectionLength = 0
-        txtResults.SelectionStart = Len(txtResults.Text) - 1
+        txtResults.SelectionStart = Math.Max(0, Len(txtResults.Text) - 1)
         txtResults.ScrollToCaret()
 
     End Sub

@@ -27,11 +27,28 @@ Public Class ModemSampleTests
     End Sub
 
     <Fact>
+    Public Sub StartWithNoLinesListsNoneAndOnAndOffLogTheirErrors()
+        form.Dispose()
+        WithNoLines(
+            Sub()
+                Dim empty = ShowForm(Function() New frmMain())
+                Assert.Empty(empty.Combo1.Items)
+                Click(empty.cmdOn)
+                Click(empty.cmdOff)
+                WaitFor(empty.txtResults, ":Error open: (LINEERR_BADDEVICEID)", ":LineClose Error: (LINEERR_INVALLINEHANDLE)", ":Shutdown  is success.")
+                empty.Dispose()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LineInfoAndLocalInformation()
         form.Combo1.SelectedIndex = 2
         Click(form.cmdLineInfo)
         Click(form.cmdLocInfo)
         WaitFor(form.txtResults, "Device Name:Voice Line" & vbCrLf, "Data Mode:0" & vbCrLf, "Auto Voice:1" & vbCrLf, "IsOpened:False", "Local country Code:1" & vbCrLf, "Local city Code:212" & vbCrLf)
+        form.txtResults.Text = ""
+        Click(form.cmdLocInfo)
+        Assert.StartsWith("Local country Code:1" & vbCrLf, form.txtResults.Text)
     End Sub
 
     <Fact>
@@ -54,6 +71,8 @@ Public Class ModemSampleTests
         Click(form.cmdOn)
         Click(form.cmdOff)
         WaitFor(form.txtResults, ":LineOpen Voice Modem success.", ":Close Voice Modem is success.", ":Shutdown Voice Modem is success.")
+        Click(form.cmdOn)
+        Assert.EndsWith(":LineOpen Voice Modem success." & vbCrLf, form.txtResults.Text)
     End Sub
 
     <Fact>
@@ -77,7 +96,7 @@ Public Class ModemSampleTests
         form.txtPhoneNum.Text = "5550100"
         Click(form.cmdDial)
         WaitFor(form.txtResults, ":Dialing '5550100' in line index:0")
-        Assert.StartsWith("LineMakeCall to 5550100  in:Voice Modem" & vbCrLf, form.txtResults.Text)
+        Assert.Contains("LineMakeCall to 5550100  in:Voice Modem" & vbCrLf, form.txtResults.Text)
         Telephony.FarEnd("answer 0")
         WaitFor(form.txtResults, ":The call in line index:0 is connected")
     End Sub
