@@ -17,14 +17,30 @@ namespace CSharp.Tests
             return (T)TelephonyControl.Create(((CoClassAttribute)typeof(T).GetCustomAttributes(typeof(CoClassAttribute), false)[0]).CoClass.GUID);
         }
 
-        [Fact]
-        public void CallerIdEventsReachEachSubscriptionUntilRemoved()
+        static cCallerID OpenCallerId()
         {
             var control = Create<cCallerID>();
             control.Init("Trial Mode.");
             control.LineInitialize();
             control.LineIndex = 0;
             Assert.Equal(0, control.LineOpen(Caller_ID_ActiveX.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, Caller_ID_ActiveX.LINEMEDIAMODE.LINEMEDIAMODE_DATAMODEM));
+            return control;
+        }
+
+        static cTapi OpenModem()
+        {
+            var control = Create<cTapi>();
+            control.Init("Trial Mode.");
+            control.LineInitialize();
+            control.LineIndex = 0;
+            Assert.Equal(0, control.LineOpen(TAPI_Modem.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, TAPI_Modem.LINEMEDIAMODE.LINEMEDIAMODE_AUTOMATEDVOICE));
+            return control;
+        }
+
+        [Fact]
+        public void CallerIdEventsReachEachSubscriptionUntilRemoved()
+        {
+            var control = OpenCallerId();
             int first = 0, second = 0;
             string caller = null;
             __cCallerID_RingEventHandler one = n => Interlocked.Increment(ref first);
@@ -51,11 +67,7 @@ namespace CSharp.Tests
         [Fact]
         public void ModemEventsReachEachSubscriptionUntilRemoved()
         {
-            var control = Create<cTapi>();
-            control.Init("Trial Mode.");
-            control.LineInitialize();
-            control.LineIndex = 0;
-            Assert.Equal(0, control.LineOpen(TAPI_Modem.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, TAPI_Modem.LINEMEDIAMODE.LINEMEDIAMODE_AUTOMATEDVOICE));
+            var control = OpenModem();
             int first = 0, second = 0;
             __cTapi_MonitorDigitEventHandler one = d => Interlocked.Increment(ref first);
             control.remove_MonitorDigit(one);
@@ -78,15 +90,8 @@ namespace CSharp.Tests
         [Fact]
         public void DisposedEventProvidersStopTheirHandlers()
         {
-            var callerId = Create<cCallerID>();
-            var modem = Create<cTapi>();
-            callerId.Init("Trial Mode.");
-            modem.Init("Trial Mode.");
-            callerId.LineInitialize();
-            modem.LineInitialize();
-            callerId.LineIndex = modem.LineIndex = 0;
-            callerId.LineOpen(Caller_ID_ActiveX.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, Caller_ID_ActiveX.LINEMEDIAMODE.LINEMEDIAMODE_DATAMODEM);
-            modem.LineOpen(TAPI_Modem.LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER, TAPI_Modem.LINEMEDIAMODE.LINEMEDIAMODE_AUTOMATEDVOICE);
+            var callerId = OpenCallerId();
+            var modem = OpenModem();
             int rings = 0, callers = 0;
             var callerIdEvents = Provider<__cCallerID_Event>(callerId);
             var modemEvents = Provider<__cTapi_Event>(modem);

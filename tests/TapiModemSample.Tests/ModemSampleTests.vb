@@ -29,14 +29,12 @@ Public Class ModemSampleTests
     <Fact>
     Public Sub StartWithNoLinesListsNoneAndOnAndOffLogTheirErrors()
         form.Dispose()
-        WithNoLines(
-            Sub()
-                Dim empty = ShowForm(Function() New frmMain())
+        WithNoLines(Function() New frmMain(),
+            Sub(empty)
                 Assert.Empty(empty.Combo1.Items)
                 Click(empty.cmdOn)
                 Click(empty.cmdOff)
                 WaitFor(empty.txtResults, ":Error open: (LINEERR_BADDEVICEID)", ":LineClose Error: (LINEERR_INVALLINEHANDLE)", ":Shutdown  is success.")
-                empty.Dispose()
             End Sub)
     End Sub
 

@@ -35,14 +35,12 @@ Public Class CallerIdSampleTests
     <Fact>
     Public Sub WithNoLinesOnAnswerAndOffLogTheirErrors()
         form.Dispose()
-        WithNoLines(
-            Sub()
-                Dim empty = ShowForm(Function() New frmMain())
+        WithNoLines(Function() New frmMain(),
+            Sub(empty)
                 Click(empty.cmdOn)
                 Click(empty.cmdAnswer)
                 Click(empty.cmdOff)
                 WaitFor(empty.txtResults, ":Error open: (LINEERR_BADDEVICEID)", "::LineAnswer Error: (LINEERR_INVALLINEHANDLE)", ":LineClose Error: (LINEERR_INVALLINEHANDLE)", ":Shutdown  is success.")
-                empty.Dispose()
             End Sub)
     End Sub
 

@@ -60,13 +60,15 @@ Public Module Ui
         Return seen
     End Function
 
-    ''' <summary>Runs act while TAPI's settings hold the dialing location and no line.</summary>
-    Public Sub WithNoLines(act As Action)
+    ''' <summary>Runs act on a form started while TAPI's settings hold the dialing location and no line.</summary>
+    Public Sub WithNoLines(Of T As Form)(create As Func(Of T), act As Action(Of T))
         Dim path = Stubs.Telephony.SettingsPath
         Stubs.Telephony.SettingsPath = IO.Path.GetTempFileName()
         IO.File.WriteAllText(Stubs.Telephony.SettingsPath, "location=1,212")
         Try
-            act()
+            Using form = ShowForm(create)
+                act(form)
+            End Using
         Finally
             IO.File.Delete(Stubs.Telephony.SettingsPath)
             Stubs.Telephony.SettingsPath = path
