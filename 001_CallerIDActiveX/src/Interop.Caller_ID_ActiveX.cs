@@ -52,12 +52,12 @@ namespace Caller_ID_ActiveX {
         }
         
         /// <summary>
-        /// a is the caller name and b is the caller number, in the order of CallerID on
-        /// __cCallerID. Swapping them here would swap them for every handler.
+        /// The caller name comes before the number, in the order of CallerID on __cCallerID.
+        /// Swapping them here would swap them for every handler.
         /// </summary>
-        public void CallerID(string a, string b) {
+        public void CallerID(string CallerName, string CallerNumber) {
             if ((this.m_CallerIDDelegate != null)) {
-                this.m_CallerIDDelegate(a, b);
+                this.m_CallerIDDelegate(CallerName, CallerNumber);
             }
             return;
         }
@@ -70,11 +70,11 @@ namespace Caller_ID_ActiveX {
         }
         
         /// <summary>
-        /// a is passed unchanged as the RingNumber argument.
+        /// RingNumber is passed on unchanged.
         /// </summary>
-        public void Ring(int a) {
+        public void Ring(int RingNumber) {
             if ((this.m_RingDelegate != null)) {
-                this.m_RingDelegate(a);
+                this.m_RingDelegate(RingNumber);
             }
             return;
         }
@@ -87,11 +87,11 @@ namespace Caller_ID_ActiveX {
         }
         
         /// <summary>
-        /// a and b are passed unchanged as ProcNumber and ResultNumber, in that order.
+        /// ProcNumber and ResultNumber are passed on unchanged, in that order.
         /// </summary>
-        public void ProcNumber(int a, int b) {
+        public void ProcNumber(int ProcNumber, int ResultNumber) {
             if ((this.m_ProcNumberDelegate != null)) {
-                this.m_ProcNumberDelegate(a, b);
+                this.m_ProcNumberDelegate(ProcNumber, ResultNumber);
             }
             return;
         }
@@ -163,7 +163,7 @@ namespace Caller_ID_ActiveX {
             // If the container has no connection point for this identifier, the call fails here,
             // before any sink is created.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp_Guid, out pCP);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.UCOMIConnectionPoint)(pCP));
+            this.m_ConnectionPoint = pCP;
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

@@ -373,7 +373,7 @@ namespace TAPI_Modem
             // If the container has no connection point for this interface, the call throws before
             // either field is assigned. A later add then retries Init.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out connectionPoint);
-            this.m_ConnectionPoint = (UCOMIConnectionPoint)connectionPoint;
+            this.m_ConnectionPoint = connectionPoint;
             // A fresh list each time Init runs, because the last removal sets it to null.
             this.m_aEventSinkHelpers = new ArrayList();
             return;
