@@ -22,7 +22,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fraTAPI.Enter
+    Private Sub fraTAPI_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fraTAPI.Enter
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -173,19 +173,19 @@ Public Class frmMain
     ''' Events log the control's current LineIndex, last set by the load loop, ON or Line Info. It
     ''' is not an index carried by the event.
     ''' </summary>
-    Private Sub AXcCallerID1_Connected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.Connected
+    Private Sub AxcCallerID1_Connected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.Connected
         txtResults.Text = txtResults.Text + Now + ":The call in line index:" + CStr(AxcCallerID1.LineIndex) & " is connected" + Chr(13) + Chr(10)
     End Sub
 
-    Private Sub AXcCallerID1_Disconnected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.Disconnected
+    Private Sub AxcCallerID1_Disconnected(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.Disconnected
         txtResults.Text = txtResults.Text + Now + ":Disconnected call in line index:" + CStr(AxcCallerID1.LineIndex) + Chr(13) + Chr(10)
     End Sub
 
-    Private Sub AXcCallerID1_Idle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.Idle
+    Private Sub AxcCallerID1_Idle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.Idle
         txtResults.Text = txtResults.Text + Now + ":Idel call in line index:" + CStr(AxcCallerID1.LineIndex) + Chr(13) + Chr(10)
     End Sub
 
-    Private Sub AXcCallerID1_IncomingCall(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.IncomingCall
+    Private Sub AxcCallerID1_IncomingCall(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AxcCallerID1.IncomingCall
         txtResults.Text = txtResults.Text + Now + ":Incoming call in line index:" + CStr(AxcCallerID1.LineIndex) + Chr(13) + Chr(10)
     End Sub
 
@@ -207,7 +207,7 @@ Public Class frmMain
         txtResults.ScrollToCaret()
     End Sub
 
-    Private Sub AxcCallerID1_CallerID1(ByVal sender As System.Object, ByVal e As AxCaller_ID_ActiveX.__cCallerID_CallerIDEvent) Handles AxcCallerID1.CallerID
+    Private Sub AxcCallerID1_CallerID(ByVal sender As System.Object, ByVal e As AxCaller_ID_ActiveX.__cCallerID_CallerIDEvent) Handles AxcCallerID1.CallerID
 
         txtResults.Text = txtResults.Text + "Caller name:" + e.callerName + " Caller number:" + e.callerNumber + " in line index: " + CStr(AxcCallerID1.LineIndex) + Chr(13) + Chr(10)
         ' The labels keep the last caller until the next CallerID event, since nothing resets them
