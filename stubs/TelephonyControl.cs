@@ -9,12 +9,13 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Threading;
 using System.Threading.Tasks;
+using TAPI_Modem;
 
 namespace Stubs
 {
     public abstract class TelephonyControl : UCOMIConnectionPointContainer, IDisposable
     {
-        const int Owner = 4;
+        const int Owner = (int)LINECALLPRIVILEGE.LINECALLPRIVILEGE_OWNER;
         readonly Type eventInterface;
         readonly ConnectionPoint point;
         readonly SynchronizationContext context = SynchronizationContext.Current;
@@ -131,10 +132,10 @@ namespace Stubs
                 if (result != 0)
                     return result;
                 object cap = deviceType;
-                short voice = (short)(line.Has(4) ? 1 : 0);
+                short voice = (short)(line.Has((int)LINEMEDIAMODE.LINEMEDIAMODE_INTERACTIVEVOICE) ? 1 : 0);
                 foreach (var field in new (string, object)[] {
-                    ("MediaUnknown", (short)0), ("MediaInteractivevoice", voice), ("MediaAutomatedvoice", (short)(line.Has(8) ? 1 : 0)),
-                    ("MediaDatamodem", (short)(line.Has(16) ? 1 : 0)), ("MediaG3fax", (short)0), ("TapiCapability", (short)1),
+                    ("MediaUnknown", (short)0), ("MediaInteractivevoice", voice), ("MediaAutomatedvoice", (short)(line.Has((int)LINEMEDIAMODE.LINEMEDIAMODE_AUTOMATEDVOICE) ? 1 : 0)),
+                    ("MediaDatamodem", (short)(line.Has((int)LINEMEDIAMODE.LINEMEDIAMODE_DATAMODEM) ? 1 : 0)), ("MediaG3fax", (short)0), ("TapiCapability", (short)1),
                     ("DeviceName", line.Name), ("MaxRate", line.MaxRate), ("Voice", voice), ("MonitorDigits", voice), ("GenerateDigits", voice) })
                     cap.GetType().GetField(field.Item1).SetValue(cap, field.Item2);
                 deviceType = (T)cap;
