@@ -6,7 +6,7 @@ using Xunit;
 
 namespace CSharp.Tests
 {
-    /// <summary>The C# caller-ID sample (P1), on the stand-in control and lines.</summary>
+    /// <summary>The C# caller-ID sample, on the stand-in control and lines.</summary>
     public class CallerIdSampleTests : IDisposable
     {
         readonly frmMain form = Ui.Show(() => new frmMain());

@@ -8,7 +8,7 @@ using Xunit;
 
 namespace CSharp.Tests
 {
-    /// <summary>A COM client's subscriptions through the coclass interfaces and the libraries' event providers (L1, L2).</summary>
+    /// <summary>A COM client's subscriptions through the coclass interfaces and the libraries' event providers.</summary>
     public class EventProviderTests
     {
         static T Create<T>()

@@ -6,7 +6,7 @@ using Xunit;
 
 namespace CSharp.Tests
 {
-    /// <summary>The Windows Forms hosts before their control exists (L3, L4).</summary>
+    /// <summary>The Windows Forms hosts before their control exists.</summary>
     public class HostTests
     {
         [Theory]

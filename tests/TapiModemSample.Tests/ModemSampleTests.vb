@@ -3,7 +3,7 @@ Imports Stubs
 Imports Tapi_Modem_Sample
 Imports Xunit
 
-''' <summary>The Visual Basic modem sample (P3), on the stand-in control and lines.</summary>
+''' <summary>The Visual Basic modem sample, on the stand-in control and lines.</summary>
 Public Class ModemSampleTests
     Implements IDisposable
 

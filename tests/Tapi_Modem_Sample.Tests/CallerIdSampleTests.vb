@@ -2,7 +2,7 @@ Imports Stubs
 Imports Tapi_Modem_Sample
 Imports Xunit
 
-''' <summary>The Visual Basic caller-ID sample (P2), on the stand-in control and lines.</summary>
+''' <summary>The Visual Basic caller-ID sample, on the stand-in control and lines.</summary>
 Public Class CallerIdSampleTests
     Implements IDisposable
 
